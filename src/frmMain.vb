@@ -33,8 +33,10 @@ Public Class frmMain
             Dim binaryContent((bInput)) As Byte
             Dim i As Integer
             Dim fStream2 As IO.FileStream
-            fStream.Read(binaryContent, 0, bInput)
-            fStream.Close()
+            Using fStream
+                fStream.Read(binaryContent, 0, bInput)
+                fStream.Close()
+            End Using
             ' Drops that spare byte so the copy keeps the file's exact length.
             ReDim Preserve binaryContent((binaryContent.GetUpperBound(0) - 1))
             ' Zeroes the final 20 bytes, e.g. indices 80 to 99 of a 100-byte file. Files under 20
@@ -44,8 +46,10 @@ Public Class frmMain
             Next
             ' Create replaces any existing output file.
             fStream2 = New IO.FileStream(sDest, IO.FileMode.Create)
-            fStream2.Write(binaryContent, 0, binaryContent.Length)
-            fStream2.Close()
+            Using fStream2
+                fStream2.Write(binaryContent, 0, binaryContent.Length)
+                fStream2.Close()
+            End Using
             MsgBox("Fix was successful.", MsgBoxStyle.OKOnly, "Fix Complete")
         Catch ex As System.Exception
             MsgBox(ex.ToString)

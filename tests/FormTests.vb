@@ -86,4 +86,17 @@ Public Class FormTests
         End Using
         Assert.False(File.Exists(Path.Combine(dir, "small_FIX.csm")))
     End Sub
+
+    <Fact>
+    Public Sub FixOnFullDiskShowsErrorAndReleasesOutput()
+        ' The output links to /dev/full, where each write fails as on a full disk.
+        Process.Start("ln", "-s /dev/full " & Path.Combine(dir, "big_FIX.csm")).WaitForExit()
+        Using main As New CSM_3DV_Fix.frmMain
+            main.Show()
+            SelectFile(main, MakeFile("big.csm", New Byte(9999) {}))
+            Assert.NotEqual("Fix Complete", Fix(main))
+        End Using
+        Dim ls = Process.Start(New ProcessStartInfo("ls", "-l /proc/" & Process.GetCurrentProcess().Id & "/fd") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Assert.DoesNotContain("/dev/full", ls.StandardOutput.ReadToEnd())
+    End Sub
 End Class
