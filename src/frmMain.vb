@@ -24,7 +24,6 @@ Public Class frmMain
     Private Sub btnFix_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFix.Click
         Try
             Dim bInput As Long
-            Dim nCount As Integer
             Dim fInfo As New IO.FileInfo(sSource)
             Dim fStream As IO.FileStream = fInfo.OpenRead
             bInput = fStream.Length
