@@ -41,7 +41,7 @@ Public Class frmMain
             ' Zeroes the final 20 bytes, e.g. indices 80 to 99 of a 100-byte file. Files under 20
             ' bytes throw here, and the catch reports it.
             For i = binaryContent.GetUpperBound(0) - 19 To binaryContent.GetUpperBound(0) Step 1
-                binaryContent(i) = Hex("00")
+                binaryContent(i) = 0
             Next
             ' Create replaces any existing output file.
             fStream2 = New IO.FileStream(sDest, IO.FileMode.Create)
