@@ -34,7 +34,6 @@ Public Class frmMain
             Dim fStream2 As IO.FileStream
             Using fStream
                 fStream.Read(binaryContent, 0, bInput)
-                fStream.Close()
             End Using
             ' Drops that spare byte so the copy keeps the file's exact length.
             ReDim Preserve binaryContent((binaryContent.GetUpperBound(0) - 1))
@@ -47,7 +46,6 @@ Public Class frmMain
             fStream2 = New IO.FileStream(sDest, IO.FileMode.Create)
             Using fStream2
                 fStream2.Write(binaryContent, 0, binaryContent.Length)
-                fStream2.Close()
             End Using
             MsgBox("Fix was successful.", MsgBoxStyle.OKOnly, "Fix Complete")
         Catch ex As System.Exception
